@@ -364,7 +364,6 @@ Partial Class Insurance_ReviewDetails
                                     str.AppendLine("<td style='width:10%;text-align:center' class='content'><input disabled='disabled' type='checkbox' id='chkAudit' data-slno=" & dr("MODULENO") & " data-name=" & ModuleName & " data-topup=" & dr("TOPUPBILL") & " ></input></td>")
 
                                 End If
-                                str.AppendLine("<td style='width:5%' class='content'><input type='checkbox' id='chkAudit' data-slno=" & dr("moduleNo") & " data-topup=" & dr("Topupbill") & " ></input></td>")
                             Else
                                 If Not IsDBNull(dr("TPUPFIRSTREVIEWDT")) Then
                                     str.AppendLine("<td style='width:10%;text-align:center' class='content'><input type='checkbox' id='chkFirst' style='text-align:center' data-slno=" & dr("MODULENO") & " data-name=" & dr("moduleName") & " data-topup=" & dr("TOPUPBILL") & " ></input></td>")

@@ -1,0 +1,7 @@
+Namespace Cylaza.Mediware.CAS.Domain
+    ''' <summary>
+    ''' An OP consultation. The review screen only creates it.
+    ''' </summary>
+    Public Class OpConsultDto
+    End Class
+End Namespace
