@@ -43,7 +43,6 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' </summary>
         Public Sub AddToLogFile(ByVal message As String, ByVal ex As Exception, ByVal text1 As String, ByVal text2 As String)
             Dim path As String = HostingEnvironment.MapPath(ConfigurationManager.AppSettings("ErrorLogFile"))
-            Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
             File.AppendAllText(path, DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & message & " " & text1 & " " & text2 & Environment.NewLine & ex.ToString() & Environment.NewLine)
         End Sub
     End Class

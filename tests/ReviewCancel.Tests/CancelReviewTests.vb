@@ -27,7 +27,7 @@ Public Class CancelReviewTests
         screen.Open("TU1")
         Assert.Empty(Bills(screen.Search("txtFDate=01/02/1995", "txtTDate=01/02/1995")))
         Assert.Equal({"950002"}, Bills(screen.Search("txtFDate=01/02/1995", "txtTDate=01/02/1995", "Filter=rdoPBills", "chkSecond", "chkAudit")))
-        Assert.Equal(2L, Scalar("SELECT count(*) FROM app_log WHERE us_code = 'TU1' AND apc_type = 'Review Cancel' AND apc_docno IN ('T9') AND apd_docdate = '1995-02-01'"))
+        Assert.Equal("OP,PH", Scalar("SELECT string_agg(apc_module, ',' ORDER BY apc_module) FROM app_log WHERE us_code = 'TU1' AND apc_type = 'Review Cancel' AND apd_docdate = '1995-02-01'"))
     End Sub
 
     <Fact>
