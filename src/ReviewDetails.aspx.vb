@@ -23,7 +23,14 @@ Partial Class Insurance_ReviewDetails
         If Not IsPostBack Then
             Dim ModuleName As String = Request.QueryString("DModule")
             If ModuleName = "CLINICAL" Then  'Redirect from Clinical
+                _genFun.CheckSession()
                 Dim ClinicalUserCode As String = Request.QueryString("UserCode")
+                'Only the signed-in user is handed on from Clinical
+                If ClinicalUserCode <> Session("UserCode") Then
+                    RunScript("ShowError('Warning','Permission denied');", True)
+                    txtInsurance.Style("display") = "none"
+                    Exit Sub
+                End If
                 Session("uId") = ClinicalUserCode
                 'Donot Allow If clinical database connection not available Connectionstring
                 Dim keys As String() = ConfigurationManager.AppSettings.AllKeys
@@ -47,6 +54,9 @@ Partial Class Insurance_ReviewDetails
                     If Not IsNothing(dtRights) Then
                         If dtRights.Rows.Count > 0 Then
                             If dtRights.Rows(0)("Nadd") = 0 And dtRights.Rows(0)("Nedit") = 0 And dtRights.Rows(0)("Ndelete") = 0 And dtRights.Rows(0)("Npdf") = 0 Then 'Check edit privilege
+                                RunScript("ShowError('Warning','Permission denied');", True)
+                                txtInsurance.Style("display") = "none"
+                                Exit Sub
                             End If
                         Else
                             RunScript("ShowError('Warning','Permission denied');", True)
@@ -61,6 +71,8 @@ Partial Class Insurance_ReviewDetails
                 End If
 
             End If
+            'The CancelReview page method serves only the sessions that the screen was opened for
+            Session("ReviewCancelAllowed") = True
             txtFDate.Value = DateTime.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InstalledUICulture) & ""
             txtTDate.Value = DateTime.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InstalledUICulture) & ""
         End If
@@ -265,20 +277,20 @@ Partial Class Insurance_ReviewDetails
                             str.AppendLine("<input type='hidden' id='hdnOPvscslno' value='" & dr("VSC_SLNO") & "' />")
                         End If
                         str.AppendLine("<input type='hidden' id='hdnmoduleno' value='" & dr("MODULENO") & "' />")
-                        str.AppendLine("<input type='hidden' id='hdnDoctor' value='" & dr("Doc_Name") & "' />")
+                        str.AppendLine("<input type='hidden' id='hdnDoctor' value='" & HttpUtility.HtmlEncode(dr("Doc_Name")) & "' />")
                         str.AppendLine("<input type='hidden' id='hdnDoCode' value='" & dr("DO_CODE") & "' />")
                         str.AppendLine("<input type='hidden' id='hdnPatientNo' value='" & dr("PT_NO") & "' />")
-                        str.AppendLine("<input type='hidden' id='hdnSal' value='" & dr("Sal") & "' />")
-                        str.AppendLine("<input type='hidden' id='hdnName' value='" & dr("PTC_PTNAME") & "' />")
+                        str.AppendLine("<input type='hidden' id='hdnSal' value='" & HttpUtility.HtmlEncode(dr("Sal")) & "' />")
+                        str.AppendLine("<input type='hidden' id='hdnName' value='" & HttpUtility.HtmlEncode(dr("PTC_PTNAME")) & "' />")
                         str.AppendLine("<input type='hidden' id='hdnGender' value='" & dr("GENDER") & "' />")
                         If rdoIPBills.Checked = True Then
                             str.AppendLine("<input type='hidden' id='hdnBills' value='IPC' />")
                         Else
                             str.AppendLine("<input type='hidden' id='hdnBills' value='" & dr("moduleName") & "' />")
                         End If
-                        str.AppendLine("<input type='hidden' id='hdnInsuranceDesc' value='" & dr("InsuranceDesc") & "' />")
-                        str.AppendLine("<input type='hidden' id='hdnTPADesc' value='" & dr("TPADesc") & "' />")
-                        str.AppendLine("<input type='hidden' id='hdnPolicyName' value='" & dr("Policyname") & "' />")
+                        str.AppendLine("<input type='hidden' id='hdnInsuranceDesc' value='" & HttpUtility.HtmlEncode(dr("InsuranceDesc")) & "' />")
+                        str.AppendLine("<input type='hidden' id='hdnTPADesc' value='" & HttpUtility.HtmlEncode(dr("TPADesc")) & "' />")
+                        str.AppendLine("<input type='hidden' id='hdnPolicyName' value='" & HttpUtility.HtmlEncode(dr("Policyname")) & "' />")
                         str.AppendLine("<input type='hidden' id='hdnPayerID' value='" & dr("PayerID") & "' />")
                         str.AppendLine("<input type='hidden' id='hdnReceiverID' value='" & dr("ReceiverID") & "' />")
                         str.AppendLine("<input type='hidden' id='hdnTopupbill' value='" & dr("TOPUPBILL") & "' />")
@@ -314,7 +326,7 @@ Partial Class Insurance_ReviewDetails
                                 _genFun.ConvertToDate(dr("BILLDATE"), strbilldt, "dd/MM/yyyy hh:mm:ss tt")
                                 str.AppendLine("<td style='width:5%' class='content'>" & _genFun.GetDateString(strbilldt, "dd/MM/yyyy") & "</td>")
                             Else
-                                str.AppendLine("<td style='width:5%' class='content'>""</td>")
+                                str.AppendLine("<td style='width:5%' class='content'></td>")
                             End If
 
 
@@ -329,9 +341,9 @@ Partial Class Insurance_ReviewDetails
                             str.AppendLine("<td style='width:5%;font-weight:bold;padding-left:5px;' class='content'>" & dr("BILLNO") & "</td>")
                         End If
 
-                        str.AppendLine("<td style='width:9%;text-overflow: ellipsis;max-width: 150px;' class='content' title='Dr." & dr("Doc_Name") & "'>Dr. " & dr("Doc_Name") & "</td>")
+                        str.AppendLine("<td style='width:9%;text-overflow: ellipsis;max-width: 150px;' class='content' title='Dr." & HttpUtility.HtmlEncode(dr("Doc_Name")) & "'>Dr. " & HttpUtility.HtmlEncode(dr("Doc_Name")) & "</td>")
                         str.AppendLine("<td style='width:6%;font-weight:bold;' class=''>" & dr("PT_NO") & "</td>")
-                        str.AppendLine("<td style='width:12%;font-weight:bold;text-overflow: ellipsis;max-width: 150px;' class='contentval' title='" & dr("PTC_PTNAME") & "'>" & ptphoto + " " + IIf(dr("Sal") = ".", "", dr("Sal")) + " " + dr("PTC_PTNAME"))
+                        str.AppendLine("<td style='width:12%;font-weight:bold;text-overflow: ellipsis;max-width: 150px;' class='contentval' title='" & HttpUtility.HtmlEncode(dr("PTC_PTNAME")) & "'>" & ptphoto + " " + IIf(dr("Sal") = ".", "", HttpUtility.HtmlEncode(dr("Sal"))) + " " + HttpUtility.HtmlEncode(dr("PTC_PTNAME")))
 
                         ptsal = IIf(IsDBNull(dr("ptype")) = True, "", dr("ptype"))
                         If ptsal = "Vi" Then
@@ -450,7 +462,7 @@ Partial Class Insurance_ReviewDetails
                 End If
                 str.AppendLine("</tbody>")
                 str.AppendLine("</table>")
-                RunScript("$('tblOPBills_filter').attr('style', 'z-index:1000');")
+                RunScript("$('#tblOPBills_filter').attr('style', 'z-index:1000');")
             Else
                 str.AppendLine("<span style='color:black; margin-left: 45%;'>No results found.</span>")
                 _genFun.RunScript(Me, "ShowError('Warning', 'No results found with the given criteria');", True)
@@ -462,7 +474,7 @@ Partial Class Insurance_ReviewDetails
         End Try
     End Sub
 
-    <WebMethod()> Public Shared Function CancelReview(ByVal paramData As Dictionary(Of String, String)) As String
+    <WebMethod(EnableSession:=True)> Public Shared Function CancelReview(ByVal paramData As Dictionary(Of String, String)) As String
         Dim objOutPatient As New OutPatientBLL
         Dim objDiag As DiagnoLinkBLL
         Dim _genFun As New GenFunction
@@ -473,6 +485,7 @@ Partial Class Insurance_ReviewDetails
         objConsult = New OpConsultDto
         objApplog = New ApplogDto
         Try
+            If HttpContext.Current.Session("ReviewCancelAllowed") Is Nothing Then Return "Permission denied"
             Dim selectedDate As DateTime
             Dim strslno As String() = paramData("slno").Trim().Split("~")
             Dim strTopup As String() = paramData("topup").Trim().Split("~")
@@ -483,7 +496,7 @@ Partial Class Insurance_ReviewDetails
             Dim strreason As String() = paramData("remarks").Trim().Split("~")
             Dim bills As String() = paramData("billno").Trim().Split("~")
             Dim slistbilldate As String() = paramData("billdate").Trim().Split("~")
-            Dim uscode As String = paramData("uscode").Trim()
+            Dim uscode As String = HttpContext.Current.Session("UserCode")
             Dim usercreate As String() = paramData("createuscode").Trim().Split("~")
             Dim module1 As String() = paramData("module").Trim().Split("~")
             Dim clsEclaim As EClaimBLL
@@ -535,7 +548,7 @@ Partial Class Insurance_ReviewDetails
         Catch ex As Exception
             _genFun = New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
-            Return ""
+            Return "Some bills cannot be cancelled"
         End Try
     End Function
     Protected Sub btnRefresh_Click(sender As Object, e As EventArgs) Handles btnRefresh.Click

@@ -1,16 +1,23 @@
 Public Class CancelReviewTests
     ''' <summary>
     ''' Posts ticked rows to the CancelReview page method as the page script does: each row is slno,
-    ''' module, topup, review and bill date; the remaining lists get one value per row.
+    ''' module, topup, review and bill date; the remaining lists get one value per row. The screen is
+    ''' opened by TU1, while the posted user code names TU2.
     ''' </summary>
     Private Shared Function CancelReview(ByVal ParamArray rows()() As String) As String
+        Dim screen As New Screen()
+        screen.Open("TU1")
+        Return Send(screen, rows)
+    End Function
+
+    Private Shared Function Send(ByVal screen As Screen, ByVal ParamArray rows()() As String) As String
         Dim keys() As String = {"slno", "module", "topup", "review", "billdate", "breview", "areview", "ptno", "remarks", "billno", "createuscode"}
-        Dim json As New Text.StringBuilder("{""paramData"":{""uscode"":""TU1""")
+        Dim json As New Text.StringBuilder("{""paramData"":{""uscode"":""TU2""")
         For key As Integer = 0 To keys.Length - 1
             Dim k As Integer = key
             json.Append(",""" & keys(k) & """:""" & String.Concat(rows.Select(Function(r) If(k < r.Length, r(k), "T" & k) & "~")) & """")
         Next
-        Return New Screen().CallMethod("CancelReview", json.Append("}}").ToString())
+        Return screen.CallMethod("CancelReview", json.Append("}}").ToString())
     End Function
 
     Private Shared Function Stages(ByVal table As String, ByVal id As Integer) As String
@@ -62,10 +69,21 @@ Public Class CancelReviewTests
     End Sub
 
     <Fact>
+    Public Sub OnlyASessionThatTheScreenWasOpenedForCanCancel()
+        Dim id As Integer = AddBill("OPC", "970002", New Date(1997, 1, 2), "F")
+        Dim clerk As New Screen()
+        clerk.Open("TU2")
+        For Each screen As Screen In {New Screen(), clerk}
+            Assert.Equal("""Permission denied""", Send(screen, {CStr(id), "OPC", "N", "F", "02/01/1997 00:00:00"}))
+        Next
+        Assert.Equal("t,Test Reviewer,f,N,f,f,N", Stages("op_bills", id))
+    End Sub
+
+    <Fact>
     Public Sub AnErrorGoesToTheErrorLog()
         Dim log As String = IO.Path.Combine(AppContext.BaseDirectory, "../../../../../src/App_Data/ErrorLog.txt")
         Dim before As Long = If(IO.File.Exists(log), New IO.FileInfo(log).Length, 0)
-        Assert.Equal("""""", CancelReview({"not a number", "OPC", "N", "F", "01/01/1997 00:00:00"}))
+        Assert.Equal("""Some bills cannot be cancelled""", CancelReview({"not a number", "OPC", "N", "F", "01/01/1997 00:00:00"}))
         Assert.Contains("Method : CancelReview", IO.File.ReadAllText(log).Substring(CInt(before)))
     End Sub
 

@@ -15,6 +15,7 @@ Public Class OpenScreenTests
         Dim html As String = New Screen().Open("TU2")
         Assert.Contains("ShowError('Warning','Permission denied')", html)
         Assert.Matches("id=""txtInsurance""[^>]*display:none", html)
+        Assert.Contains("ShowError('Warning','Permission denied')", New Screen().Open("TU3"))
         Assert.DoesNotContain("Permission denied", New Screen().Open("TADM"))
     End Sub
 
@@ -31,12 +32,14 @@ Public Class OpenScreenTests
     End Sub
 
     <Fact>
-    Public Sub OpensFromTheClinicalModule()
-        Dim screen As New Screen()
-        Dim html As String = screen.Load("/Insurance/ReviewDetails.aspx?DModule=CLINICAL&UserCode=U1")
+    Public Sub OpensFromTheClinicalModuleForTheSignedInUserOnly()
+        Dim screen As New Screen() With {.Url = "/Insurance/ReviewDetails.aspx?DModule=CLINICAL&UserCode=TU1"}
+        Assert.Equal(Net.HttpStatusCode.Found, screen.Client.GetAsync(screen.Url).Result.StatusCode)
+        Dim html As String = screen.Open("TU1")
         Assert.Contains("id=""btSearch""", html)
         Assert.DoesNotContain("Connection to clinical database not found", html)
         Assert.Equal(DateText(Date.Today), screen.Fields("txtFDate"))
         Assert.Equal(DateText(Date.Today), screen.Fields("txtTDate"))
+        Assert.Contains("ShowError('Warning','Permission denied')", screen.Load("/Insurance/ReviewDetails.aspx?DModule=CLINICAL&UserCode=TU2"))
     End Sub
 End Class

@@ -45,6 +45,17 @@ Public Class SearchTests
     End Sub
 
     <Fact>
+    Public Sub NamesWithMarkupAreListedAsText()
+        Execute("INSERT INTO patients VALUES ('0987000003', 'Ms.', '<b>Jane</b> O''Neil', 'F', NULL, NULL) ON CONFLICT DO NOTHING")
+        AddBill("OPC", "930002", New Date(1993, 2, 1), "F", patient:="0987000003")
+        Dim screen As New Screen()
+        screen.Open("TU1")
+        Dim delta As String = screen.Search("txtFDate=01/02/1993", "txtTDate=01/02/1993")
+        Assert.DoesNotContain("<b>Jane", delta)
+        Assert.Contains("title='&lt;b&gt;Jane&lt;/b&gt; O&#39;Neil'", delta)
+    End Sub
+
+    <Fact>
     Public Sub FiltersAreCheckedBeforeSearching()
         Dim screen As New Screen()
         screen.Open("TU1")

@@ -2,8 +2,9 @@
 
 ''' <summary>
 ''' The running site (bash scripts/site.sh start) and its database. The tests' own rows: users TU1
-''' (group TG1, with rights on module TINS, submenu 9001), TU2 (group TG2, none) and TADM
-''' (SUPPORTADMIN, group TG2); patients 0987...; doctor TD1; TPA TT1; insurer TI1.
+''' (group TG1, with rights on module TINS, submenu 9001), TU2 (group TG2, none), TU3 (group TG3, a
+''' rights row of zeros) and TADM (SUPPORTADMIN, group TG2); patients 0987...; doctor TD1; TPA TT1;
+''' insurer TI1.
 ''' </summary>
 Public Module Site
     Public ReadOnly BaseUrl As String = If(Environment.GetEnvironmentVariable("REVIEWCANCEL_URL"), "http://127.0.0.1:8080")
@@ -17,8 +18,8 @@ Public Module Site
         Execute("DELETE FROM op_bills WHERE pt_no LIKE '0987%'")
         Execute("DELETE FROM ip_bills WHERE pt_no LIKE '0987%'")
         Execute("DELETE FROM app_log WHERE us_code = 'TU1'")
-        Execute("INSERT INTO users VALUES ('TU1', 'Test Reviewer', 'TG1'), ('TU2', 'Test Clerk', 'TG2'), ('TADM', 'SUPPORTADMIN', 'TG2') ON CONFLICT DO NOTHING")
-        Execute("INSERT INTO user_rights VALUES ('TG1', 'TINS', '9001', 1, 0, 0, 0) ON CONFLICT DO NOTHING")
+        Execute("INSERT INTO users VALUES ('TU1', 'Test Reviewer', 'TG1'), ('TU2', 'Test Clerk', 'TG2'), ('TU3', 'Test Viewer', 'TG3'), ('TADM', 'SUPPORTADMIN', 'TG2') ON CONFLICT DO NOTHING")
+        Execute("INSERT INTO user_rights VALUES ('TG1', 'TINS', '9001', 1, 0, 0, 0), ('TG3', 'TINS', '9001', 0, 0, 0, 0) ON CONFLICT DO NOTHING")
         Execute("INSERT INTO patients VALUES ('0987000001', 'Mr.', 'Test Patient', 'M', NULL, 'Vi'), ('0987000002', '.', 'Second Patient', 'F', NULL, NULL) ON CONFLICT DO NOTHING")
         Execute("INSERT INTO doctors VALUES ('TD1', 'Test Doctor') ON CONFLICT DO NOTHING")
         Execute("INSERT INTO tpas VALUES ('TT1', 'Test TPA One', 'R1') ON CONFLICT DO NOTHING")
