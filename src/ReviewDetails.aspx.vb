@@ -153,7 +153,7 @@ Partial Class Insurance_ReviewDetails
             Dim ptno = txtPatientIds.Value
             Dim stpacode As String = hidTPACode.Value
             Dim sinsucode As String = hidInsCode.Value
-            Dim slimit As Integer
+            Dim billNoLength As Integer
             Dim dr As DataRow
             dt = New DataTable
             dtOPB = New DataTable
@@ -161,28 +161,28 @@ Partial Class Insurance_ReviewDetails
             str = New StringBuilder
             Dim i = 0
             Dim objsettings As HospitalSettingsDto
-            Dim objsetting As SettingsBLL
+            Dim clsSettings As SettingsBLL
             Dim objPatient As PatientBLL
-            Dim paTid As String
+            Dim billNo As String
             Dim billtch As String
-            paTid = txtBillno.Value
-            slimit = txtBillno.Value.Length
+            billNo = txtBillno.Value
+            billNoLength = txtBillno.Value.Length
             objsettings = New HospitalSettingsDto
-            objsetting = New SettingsBLL
-            objsettings = objsetting.GetHospitalSettings()
+            clsSettings = New SettingsBLL
+            objsettings = clsSettings.GetHospitalSettings()
 
             If txtBillno.Value = "" Then
             Else
-                If slimit = 6 Then
+                If billNoLength = 6 Then
                 Else
-                    If slimit < 6 Then
-                        While paTid.Length < 6
-                            paTid = "0" & paTid
+                    If billNoLength < 6 Then
+                        While billNo.Length < 6
+                            billNo = "0" & billNo
                         End While
                     End If
                 End If
             End If
-            txtBillno.Value = paTid
+            txtBillno.Value = billNo
             objPatient = New PatientBLL
             If txtPatientIds.Value.Trim <> "" Then
                 txtPatientIds.Value = objPatient.PatientNumberConvert(txtPatientIds.Value.Trim())
@@ -248,8 +248,8 @@ Partial Class Insurance_ReviewDetails
                         Else
                             ModuleName = dr("moduleName")
                         End If
-                        Dim isModuleSkip As String = clsDiag.GetClaimStatus(ModuleNumber, ModuleName)
-                        If isModuleSkip = "S" Then
+                        Dim claimStatus As String = clsDiag.GetClaimStatus(ModuleNumber, ModuleName)
+                        If claimStatus = "S" Then
                             Continue For
                         End If
 
@@ -257,7 +257,7 @@ Partial Class Insurance_ReviewDetails
                         dr("SerialNo") = i
                         Dim strval As String
                         Dim ptphoto As String = ""
-                        Dim ptsal As Object
+                        Dim patientType As Object
                         Dim Pttype As String = ""
                         If IsDBNull(dr("PATIENTPHOTO")) Then
                             ptphoto = "<img src='../img/nophoto.png' style='width:20px;' id='imgPatient'/>"
@@ -345,11 +345,11 @@ Partial Class Insurance_ReviewDetails
                         str.AppendLine("<td style='width:6%;font-weight:bold;' class=''>" & dr("PT_NO") & "</td>")
                         str.AppendLine("<td style='width:12%;font-weight:bold;text-overflow: ellipsis;max-width: 150px;' class='contentval' title='" & HttpUtility.HtmlEncode(dr("PTC_PTNAME")) & "'>" & ptphoto + " " + IIf(dr("Sal") = ".", "", HttpUtility.HtmlEncode(dr("Sal"))) + " " + HttpUtility.HtmlEncode(dr("PTC_PTNAME")))
 
-                        ptsal = IIf(IsDBNull(dr("ptype")) = True, "", dr("ptype"))
-                        If ptsal = "Vi" Then
+                        patientType = IIf(IsDBNull(dr("ptype")) = True, "", dr("ptype"))
+                        If patientType = "Vi" Then
 
                             str.AppendLine(" <img src='../Img/vip.png' title='' style='width:20px'>")
-                        ElseIf ptsal = "Vv" Then
+                        ElseIf patientType = "Vv" Then
                             str.AppendLine(" <img src='../Img/vvip.png' title='' style='width:20px'>")
                         End If
                         str.AppendLine("</td>") 'ptype
@@ -489,7 +489,7 @@ Partial Class Insurance_ReviewDetails
             Dim selectedDate As DateTime
             Dim strslno As String() = paramData("slno").Trim().Split("~")
             Dim strTopup As String() = paramData("topup").Trim().Split("~")
-            Dim strfrev As String() = paramData("review").Trim().Split("~")
+            Dim strreview As String() = paramData("review").Trim().Split("~")
             Dim strareview As String() = paramData("areview").Trim().Split("~")
             Dim strbreview As String() = paramData("breview").Trim().Split("~")
             Dim strptno As String() = paramData("ptno").Trim().Split("~")
@@ -498,7 +498,7 @@ Partial Class Insurance_ReviewDetails
             Dim slistbilldate As String() = paramData("billdate").Trim().Split("~")
             Dim uscode As String = HttpContext.Current.Session("UserCode")
             Dim usercreate As String() = paramData("createuscode").Trim().Split("~")
-            Dim module1 As String() = paramData("module").Trim().Split("~")
+            Dim moduleNames As String() = paramData("module").Trim().Split("~")
             Dim clsEclaim As EClaimBLL
             Dim sResult As String = ""
             Dim outval As String = ""
@@ -506,17 +506,17 @@ Partial Class Insurance_ReviewDetails
             Dim strmodule = ""
             For i = 0 To strslno.Length - 2
                 bSuccess = False
-                If strslno(i) <> "" And module1(i) <> "" And strTopup(i) <> "" And strfrev(i) <> "" Then
+                If strslno(i) <> "" And moduleNames(i) <> "" And strTopup(i) <> "" And strreview(i) <> "" Then
                     objApplog.APC_ACTION = "C"
                     objApplog.APC_BEFORE = strbreview(i)
                     objApplog.APC_AFTER = strareview(i)
-                    If module1(i) = "IPC" Then
+                    If moduleNames(i) = "IPC" Then
                         strmodule = "IP"
-                    ElseIf module1(i) = "OPC" Then
+                    ElseIf moduleNames(i) = "OPC" Then
                         strmodule = "OP"
-                    ElseIf module1(i) = "PBL" Then
+                    ElseIf moduleNames(i) = "PBL" Then
                         strmodule = "PH"
-                    ElseIf module1(i) = "BIL" Then
+                    ElseIf moduleNames(i) = "BIL" Then
                         strmodule = "BL"
                     End If
                     objApplog.APC_MODULE = strmodule
@@ -531,7 +531,7 @@ Partial Class Insurance_ReviewDetails
                     objApplog.APD_DOCDATE = selectedDate
                     objApplog.PT_NO = strptno(i)
                     objApplog.APC_DOCNO = bills(i)
-                    bSuccess = objDiag.CancelReviewProcess(strslno(i), module1(i), strfrev(i), strTopup(i), objApplog)
+                    bSuccess = objDiag.CancelReviewProcess(strslno(i), moduleNames(i), strreview(i), strTopup(i), objApplog)
                 End If
                 If bSuccess = False Then
                     outval = "Some bills cannot be cancelled"

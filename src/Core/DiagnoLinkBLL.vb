@@ -66,21 +66,21 @@ Namespace Cylaza.Mediware.CAS.Core
         ''' in one transaction. False, with nothing written, when the bill has no such stage.
         ''' </summary>
         Public Function CancelReviewProcess(ByVal slno As String, ByVal moduleName As String, ByVal review As String, ByVal topup As String, ByVal applog As ApplogDto) As Boolean
-            Dim p As String = If(topup = "Y", "tpup", "")
-            Dim auditClear As String = p & "audits = 'N', " & p & "audituscode = NULL"
-            Dim secondClear As String = p & "secreviewdt = NULL, " & p & "secreviewuscode = NULL, " & If(p = "", "secreviewuser = NULL, ", "") & auditClear
-            Dim firstClear As String = p & "firstreviewdt = NULL, " & p & "firstreviewuscode = NULL, " & If(p = "", "firstreviewuser = NULL, ", "") & secondClear
+            Dim columnPrefix As String = If(topup = "Y", "tpup", "")
+            Dim auditClear As String = columnPrefix & "audits = 'N', " & columnPrefix & "audituscode = NULL"
+            Dim secondClear As String = columnPrefix & "secreviewdt = NULL, " & columnPrefix & "secreviewuscode = NULL, " & If(columnPrefix = "", "secreviewuser = NULL, ", "") & auditClear
+            Dim firstClear As String = columnPrefix & "firstreviewdt = NULL, " & columnPrefix & "firstreviewuscode = NULL, " & If(columnPrefix = "", "firstreviewuser = NULL, ", "") & secondClear
             Dim setClause, stageDone As String
             Select Case review
                 Case "F"
                     setClause = firstClear
-                    stageDone = p & "firstreviewdt IS NOT NULL"
+                    stageDone = columnPrefix & "firstreviewdt IS NOT NULL"
                 Case "S"
                     setClause = secondClear
-                    stageDone = p & "secreviewdt IS NOT NULL"
+                    stageDone = columnPrefix & "secreviewdt IS NOT NULL"
                 Case "A"
                     setClause = auditClear
-                    stageDone = p & "audits <> 'N'"
+                    stageDone = columnPrefix & "audits <> 'N'"
                 Case Else
                     Return False
             End Select

@@ -58,10 +58,10 @@ Public Module Site
             "INSERT INTO ip_bills (dm_no, ip_no, admitdate, disdate, do_code, pt_no, tp_code, ins_code, topupbill) VALUES (@p0, 'IP' || @p0, @p1 - interval '3 days', @p1, 'TD1', @p2, 'TT1', 'TI1', @p3) RETURNING moduleno",
             "INSERT INTO op_bills (modulename, billno, billdate, do_code, pt_no, tp_code, ins_code, topupbill) VALUES (@p4, @p0, @p1, 'TD1', @p2, 'TT1', 'TI1', @p3) RETURNING moduleno"),
             billNo, billDate, patient, If(topup, "Y", "N"), moduleName))
-        Dim p As String = If(topup, "tpup", "")
-        Dim sql As String = p & "firstreviewdt = now(), " & p & "firstreviewuscode = 'TU1'" & If(topup, "", ", firstreviewuser = 'Test Reviewer'")
-        If stage <> "F" Then sql &= ", " & p & "secreviewdt = now(), " & p & "secreviewuscode = 'TU1'" & If(topup, "", ", secreviewuser = 'Test Reviewer'")
-        If stage = "A" Then sql &= ", " & p & "audits = 'Y', " & p & "audituscode = 'TU1'"
+        Dim columnPrefix As String = If(topup, "tpup", "")
+        Dim sql As String = columnPrefix & "firstreviewdt = now(), " & columnPrefix & "firstreviewuscode = 'TU1'" & If(topup, "", ", firstreviewuser = 'Test Reviewer'")
+        If stage <> "F" Then sql &= ", " & columnPrefix & "secreviewdt = now(), " & columnPrefix & "secreviewuscode = 'TU1'" & If(topup, "", ", secreviewuser = 'Test Reviewer'")
+        If stage = "A" Then sql &= ", " & columnPrefix & "audits = 'Y', " & columnPrefix & "audituscode = 'TU1'"
         Execute("UPDATE " & table & " SET " & sql & " WHERE moduleno = @p0", id)
         Return id
     End Function
