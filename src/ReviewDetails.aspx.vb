@@ -49,8 +49,7 @@ Partial Class Insurance_ReviewDetails
                 If Session("UserName") = "SUPPORTADMIN" Then
                 Else
                     Dim clsEclaim As EClaimBLL = New EClaimBLL
-                    Dim dtRights As New DataTable
-                    dtRights = clsEclaim.GetUserRights(Request.QueryString("Module"), Request.QueryString("Nsubmenuid"), Session("grpID"))
+                    Dim dtRights As DataTable = clsEclaim.GetUserRights(Request.QueryString("Module"), Request.QueryString("Nsubmenuid"), Session("grpID"))
                     If Not IsNothing(dtRights) Then
                         If dtRights.Rows.Count > 0 Then
                             If dtRights.Rows(0)("Nadd") = 0 And dtRights.Rows(0)("Nedit") = 0 And dtRights.Rows(0)("Ndelete") = 0 And dtRights.Rows(0)("Npdf") = 0 Then 'Check edit privilege
@@ -137,7 +136,7 @@ Partial Class Insurance_ReviewDetails
         If addScriptTag Then
             Script = "$(document).ready(function() {   " & Script & "});$('#rmbType').trigger('change');"
         End If
-        ScriptManager.RegisterClientScriptBlock(Me, Me.GetType(), DateTime.Now.ToString("yyyyMMddHHmmss") & CStr(Rnd(1500)), Script, True)
+        ScriptManager.RegisterClientScriptBlock(Me, Me.GetType(), DateTime.Now.ToString("yyyyMMddHHmmss") & Rnd(1500), Script, True)
     End Sub
     Private Sub BindGrid(ByVal frmdate As DateTime, ByVal todate As DateTime)
         Try
@@ -146,11 +145,7 @@ Partial Class Insurance_ReviewDetails
             Dim dtOPB As DataTable
             Dim strbilldt As DateTime
             Dim dischargedt As DateTime
-            Dim strvisitdt As DateTime
             Dim str As StringBuilder
-            Dim sbilldt = ""
-            Dim sbillno = txtBillno.Value
-            Dim ptno = txtPatientIds.Value
             Dim stpacode As String = hidTPACode.Value
             Dim sinsucode As String = hidInsCode.Value
             Dim billNoLength As Integer
@@ -164,10 +159,8 @@ Partial Class Insurance_ReviewDetails
             Dim clsSettings As SettingsBLL
             Dim objPatient As PatientBLL
             Dim billNo As String
-            Dim billtch As String
             billNo = txtBillno.Value
             billNoLength = txtBillno.Value.Length
-            objsettings = New HospitalSettingsDto
             clsSettings = New SettingsBLL
             objsettings = clsSettings.GetHospitalSettings()
 
@@ -255,10 +248,8 @@ Partial Class Insurance_ReviewDetails
 
 
                         dr("SerialNo") = i
-                        Dim strval As String
                         Dim ptphoto As String = ""
                         Dim patientType As Object
-                        Dim Pttype As String = ""
                         If IsDBNull(dr("PATIENTPHOTO")) Then
                             ptphoto = "<img src='../img/nophoto.png' style='width:20px;' id='imgPatient'/>"
                         Else
@@ -331,7 +322,6 @@ Partial Class Insurance_ReviewDetails
 
 
                             If Not IsDBNull(dr("VSD_DATE")) Then
-                                Dim VisitDt As Date = IIf(IsDBNull(dr("VSD_DATE")) = True, "", dr("VSD_DATE"))
                                 str.AppendLine("<input type='hidden' id='hdnVisitdate' value='" & dr("VSD_DATE") & "' />")
                             End If
                         End If
@@ -499,8 +489,6 @@ Partial Class Insurance_ReviewDetails
             Dim uscode As String = HttpContext.Current.Session("UserCode")
             Dim usercreate As String() = paramData("createuscode").Trim().Split("~")
             Dim moduleNames As String() = paramData("module").Trim().Split("~")
-            Dim clsEclaim As EClaimBLL
-            Dim sResult As String = ""
             Dim outval As String = ""
             Dim i As Integer = 0
             Dim strmodule = ""
@@ -546,7 +534,6 @@ Partial Class Insurance_ReviewDetails
             End If
             Return ""
         Catch ex As Exception
-            _genFun = New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             Return "Some bills cannot be cancelled"
         End Try
