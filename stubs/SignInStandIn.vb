@@ -26,7 +26,7 @@ Public Class SignInStandIn
                 context.Response.Redirect(If(returnUrl, "~/"), False)
                 Return
             End If
-            context.Response.StatusCode = 403
+            context.Response.StatusCode = Net.HttpStatusCode.Forbidden
             message = "<p>Unknown user code.</p>"
         End If
         context.Response.ContentType = "text/html"
